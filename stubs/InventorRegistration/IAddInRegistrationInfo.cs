@@ -1,0 +1,14 @@
+// Stand-in for Autodesk's InventorRegistration library: what a registering program tells it about
+// the add-in to register.
+namespace InventorRegistration
+{
+    public interface IAddInRegistrationInfo
+    {
+        string GuidString { get; }
+        string DescriptiveName { get; }
+        string ExecutablePath { get; }
+        VersionSupportRule[] SupportedVersions { get; }
+        void Register();
+        void Unregister();
+    }
+}

@@ -113,6 +113,22 @@ Public MustInherit Class Button
         m_StandardIconName = StandardIconName
         m_LargeIconName = LargeIconName
         m_DisplayType = ButtonDisplayType
+
+        ' Mono can't convert an icon to a picture, so the button may go without one.
+        Dim vStdPict As Object = System.Type.Missing
+        Dim vLrgPict As Object = System.Type.Missing
+        Try
+            If Not m_StandardIconName Is Nothing Then vStdPict = ImageToPictureConverter.Convert(My.Resources.ResourceManager.GetObject(m_StandardIconName))
+            If Not m_LargeIconName Is Nothing Then vLrgPict = ImageToPictureConverter.Convert(My.Resources.ResourceManager.GetObject(m_LargeIconName))
+        Catch ex As Exception
+        End Try
+
+        m_ButtonDefinition = InventorApplication.CommandManager.ControlDefinitions.AddButtonDefinition(m_DisplayName, m_InternalName, m_CommandType, m_ClientId, _
+            m_Description, m_ToolTip, vStdPict, vLrgPict, m_DisplayType)
+        AddHandler m_ButtonDefinition.OnExecute, AddressOf OnButtonExecute
+
+        m_InputEvents = InventorApplication.CommandManager.UserInputEvents
+        AddHandler m_InputEvents.OnContextMenu, AddressOf OnContextMenu
     End Sub
 
     ''' <summary>

@@ -6,6 +6,7 @@ Friend Class CheckSpellButton
                    Optional ByVal LargeIconName As String = Nothing, Optional ByVal ButtonDisplayType As Inventor.ButtonDisplayEnum = Inventor.ButtonDisplayEnum.kAlwaysDisplayText)
         MyBase.New(DisplayName, InternalName, CommandTypesEnum, ClientId, Description, ToolTip, StandardIconName, LargeIconName, ButtonDisplayType)
         m_Command = New CheckSpellCmd()
+        m_Command.SetButton(Me)
     End Sub
 
     Protected Overrides Sub OnButtonExecute(ByVal Context As Inventor.NameValueMap)

@@ -35,7 +35,7 @@ Friend Class CheckSpellCmd
         If TextIsPreSelected() = True Then
             ExecuteCommand()
         Else
-            SubscribeToEvent(Inventor.InteractionTypeEnum.kSelection)
+            SubscribeToEvent(InteractionTypeEnum.kSelection)
         End If
 
     End Sub
@@ -268,7 +268,7 @@ Friend Class CheckSpellCmd
                             .Name = strDefaultName
 
                             Try
-                                oAttr = oNode.Attributes.Item("Font")
+                                oAttr = oNode.Attributes.ItemOf("Font")
                                 .Name = oAttr.InnerText
                             Catch ex As Exception
                                 oAttr = Nothing
@@ -279,7 +279,7 @@ Friend Class CheckSpellCmd
                             ' FontSize 1, which MakeStyleXML treats as default and leaves out.
                             .Size = conSizeTime
                             Try
-                                oAttr = oNode.Attributes.Item("FontSize")
+                                oAttr = oNode.Attributes.ItemOf("FontSize")
                                 .Size = Convert.ToSingle(oAttr.InnerText) * conSizeTime
                             Catch ex As Exception
                                 oAttr = Nothing
@@ -287,7 +287,7 @@ Friend Class CheckSpellCmd
 
                             .Bold = 0
                             Try
-                                oAttr = oNode.Attributes.Item("Bold")
+                                oAttr = oNode.Attributes.ItemOf("Bold")
                                 If oAttr.InnerText.Equals("True") Then
                                     .Bold = -1
                                 End If
@@ -297,7 +297,7 @@ Friend Class CheckSpellCmd
 
                             .Italic = 0
                             Try
-                                oAttr = oNode.Attributes.Item("Italic")
+                                oAttr = oNode.Attributes.ItemOf("Italic")
                                 If oAttr.InnerText.Equals("True") Then
                                     .Italic = -1
                                 End If
@@ -307,7 +307,7 @@ Friend Class CheckSpellCmd
 
                             .Underline = 0
                             Try
-                                oAttr = oNode.Attributes.Item("Underline")
+                                oAttr = oNode.Attributes.ItemOf("Underline")
                                 If oAttr.InnerText.Equals("True") Then
                                     .Underline = -1
                                 End If
@@ -379,7 +379,8 @@ Friend Class CheckSpellCmd
                         strStyleOverride = MakeStyleXML(oWorkDoc.Characters(lpItem).Font)
 
 
-                        For lpItem = 1 To oWorkDoc.Characters.Count
+                        ' The document's own final paragraph mark is not part of the item's text.
+                        For lpItem = 1 To oWorkDoc.Characters.Count - 1
                             If oWorkDoc.Characters(lpItem).Text = vbCr Then
                                 ' An open override is closed before a line break.
                                 If strStyleOverride <> "" And lpItem > 1 Then
@@ -429,7 +430,7 @@ Friend Class CheckSpellCmd
                             ' When the next character's font differs, the open override is closed
                             ' and a new one opens for that character. After the last character,
                             ' any open override is closed.
-                            If lpItem < oWorkDoc.Characters.Count Then
+                            If lpItem < oWorkDoc.Characters.Count - 1 Then
                                 If CheckStyle(oWorkDoc.Characters(lpItem).Font, oWorkDoc.Characters(lpItem + 1).Font) = False Then
                                     If strStyleOverride <> "" Then
                                         strSpellCheckedXML = strSpellCheckedXML & "</StyleOverride>"

@@ -73,7 +73,7 @@ Public MustInherit Class Command
     Private Sub StartInteraction()
 
         ' Create and Start interaction session 
-        m_Interaction = New GeneralTools.Interaction
+        m_Interaction = New Global.GeneralTools.Interaction
         ' The session is given a reference to this command before it starts.
         m_Interaction.SetParentCmd(Me)
         m_Interaction.StartInteraction(m_InteractionEvents)

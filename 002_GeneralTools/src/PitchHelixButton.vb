@@ -10,6 +10,7 @@ Public Class PitchHelixButton
         MyBase.New(DisplayName, InternalName, CommandTypesEnum, ClientId, Description, ToolTip, StandardIconName, LargeIconName, ButtonDisplayType)
         ' Each button owns its own command instance. Clicks reach it through OnButtonExecute.
         m_Command = New PitchHelixCmd()
+        m_Command.SetButton(Me)
     End Sub
 
     Protected Overrides Sub OnButtonExecute(ByVal Context As Inventor.NameValueMap)

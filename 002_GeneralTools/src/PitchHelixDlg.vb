@@ -73,6 +73,17 @@ Partial Class PitchHelixDlg
     End Sub
 
     ''' <summary>
+    ''' Runs the helix through Inventor's change processor on the active document, which calls back
+    ''' pitchHelixChangeProcessor_OnExecute.
+    ''' </summary>
+    Private Sub OKButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        m_pitchHelixChangeDefinition = InventorApplication.ChangeManager.Add(m_pitchHelixButton.Definition.ClientId).Add("GeneralTools:PitchHelixChange", "Pitch Helix")
+        m_pitchHelixChangeProcessor = m_pitchHelixChangeDefinition.CreateChangeProcessor()
+        AddHandler m_pitchHelixChangeProcessor.OnExecute, AddressOf pitchHelixChangeProcessor_OnExecute
+        m_pitchHelixChangeProcessor.Execute(InventorApplication.ActiveDocument)
+    End Sub
+
+    ''' <summary>
     ''' Passes the processor callback to the command. succeeded is ByRef, so the command's result
     ''' goes back to the caller.
     ''' </summary>
@@ -251,12 +262,12 @@ Partial Class PitchHelixDlg
     End Sub
 
     Private Sub RadioButtonSmooth_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioButtonSmooth.CheckedChanged
-        m_smooth = SplineFitMethodEnum.kSweetSplineFit
+        m_smooth = SplineFitMethodEnum.kSmoothSplineFit
         m_pitchHelixButton.m_Command.UpdateCommandStatus()
     End Sub
 
     Private Sub RadioButtonSweet_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioButtonSweet.CheckedChanged
-        m_smooth = SplineFitMethodEnum.kSmoothSplineFit
+        m_smooth = SplineFitMethodEnum.kSweetSplineFit
         m_pitchHelixButton.m_Command.UpdateCommandStatus()
     End Sub
 

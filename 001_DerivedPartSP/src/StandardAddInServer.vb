@@ -24,9 +24,18 @@ Public Class StandardAddInServer
     Public Sub ApplicationAddInServer_Activate(ByVal addInSiteObject As ApplicationAddInSite, ByVal firstTime As Boolean) Implements Inventor.ApplicationAddInServer.Activate
 
       Try
+         Globals.InventorApplication = addInSiteObject.Application
+         m_UserInterfaceEvents = Globals.InventorApplication.UserInterfaceManager.UserInterfaceEvents
+
+         ' The class's Guid attribute is the add-in's CLSID, the button's client id.
+         Dim strAddInCLSID As String = "{" & CType(Attribute.GetCustomAttribute(GetType(StandardAddInServer), GetType(GuidAttribute)), GuidAttribute).Value & "}"
+         m_DerivedPart_SPCmdBtnDef = CreateButton("Derived Part", "DerivedPart_SP:DerivedPart", CommandTypesEnum.kShapeEditCmdType, False, strAddInCLSID, _
+            "Derives a part file into the active part", "Derived Part")
+
          If firstTime = True Then
             ' Add-in manager is launching the Add-in. 
             ' Add-in is being loaded for the first time. 
+            Globals.InventorApplication.UserInterfaceManager.CommandBars("PMxPartFeatureCmdBar").Controls.AddButton(m_DerivedPart_SPCmdBtnDef, 0)
          Else
             ' Inventor is being launched with the Add-in already active.  firstTime 
             ' flag is still false as this is not the first invocation
@@ -51,7 +60,7 @@ Public Class StandardAddInServer
         ' Inventor objects before the add-in unloads.
         GC.WaitForPendingFinalizers()
     End Sub
-    Private Sub DerivePartBtnDef_OnExecute(ByVal Context As Inventor.NameValueMap)
+    Private Sub DerivePartBtnDef_OnExecute(ByVal Context As Inventor.NameValueMap) Handles m_DerivedPart_SPCmdBtnDef.OnExecute
         ' Exceptions are swallowed: if starting InteractionEvents fails, the form stays open
         ' without events.
         Try

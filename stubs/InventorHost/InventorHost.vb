@@ -5,6 +5,7 @@ Module InventorHost
     Private ReadOnly m_SeenForms As New List(Of Form)
     Private m_App As Inventor.Application
     Private m_AddInType As Type
+    Private m_Quitting As Boolean
 
     Function Main(ByVal args As String()) As Integer
         If args.Length <> 1 Then
@@ -30,21 +31,31 @@ Module InventorHost
                                            End Sub)
         reader.IsBackground = True
         reader.Start()
-        Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick, AddressOf OnTick
-        timer.Start()
+        StartTimer()
         Application.Run()
 
-        timer.Stop()
         addIn.Deactivate()
         Console.WriteLine("deactivated")
         Return 0
     End Function
 
+    ''' <summary>
+    ''' A timer does not tick again while its own Tick runs, so each line is carried out by a timer
+    ''' that has first started the next one: a dialog that line opens still gets the lines after it.
+    ''' </summary>
+    Private Sub StartTimer()
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, AddressOf OnTick
+        timer.Start()
+    End Sub
+
     Private Sub OnTick(ByVal sender As Object, ByVal e As EventArgs)
+        If m_Quitting Then Application.Exit()
         ReportNewWindows()
         Dim line As String = Nothing
         If Not m_Lines.TryDequeue(line) OrElse line.Trim() = "" Then Return
+        CType(sender, Timer).Dispose()
+        StartTimer()
         Console.WriteLine("> " & line)
         Try
             Execute(line.Trim())
@@ -144,10 +155,10 @@ Module InventorHost
                 m_AddInType.GetMethods().First(Function(m) m.IsDefined(attribute, False)).Invoke(Nothing, {m_AddInType})
                 Console.WriteLine(words(0) & "ed " & m_AddInType.GUID.ToString("B"))
             Case "quit"
-                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                    f.Close()
-                Next
-                Application.ExitThread()
+                ' Exit closes the windows but ends only the innermost message loop: the next tick
+                ' ends the one it runs in, down to the host's own.
+                m_Quitting = True
+                Application.Exit()
             Case Else
                 Console.WriteLine("unknown command: " & words(0))
         End Select

@@ -1,4 +1,4 @@
-// Stand-in for Autodesk's InventorRegistration library: writes and deletes the key under
+// Stand-in for the InventorRegistration helper library of Inventor's maker: writes and deletes the key under
 // HKEY_CLASSES_ROOT\CLSID where Inventor looks for add-ins.
 using System;
 using System.Runtime.InteropServices;

@@ -1,4 +1,4 @@
-// Stand-in for Autodesk's InventorRegistration library: what a registering program tells it about
+// Stand-in for the InventorRegistration helper library of Inventor's maker: what a registering program tells it about
 // the add-in to register.
 namespace InventorRegistration
 {

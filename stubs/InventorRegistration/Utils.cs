@@ -1,4 +1,4 @@
-// Stand-in for Autodesk's InventorRegistration library: the command line of a registering program.
+// Stand-in for the InventorRegistration helper library of Inventor's maker: the command line of a registering program.
 using System;
 using System.IO;
 using System.Linq;

@@ -1,4 +1,4 @@
-// Stand-in for Autodesk's InventorRegistration library: the Inventor versions an add-in is offered to.
+// Stand-in for the InventorRegistration helper library of Inventor's maker: the Inventor versions an add-in is offered to.
 namespace InventorRegistration
 {
     public enum VersionSupportType

@@ -30,9 +30,9 @@ Public MustInherit Class Command
 
     ' Implement the ButtonDefinitionEvents_OnExecute sub to start the command...
     Public Overridable Function ButtonDefinitionEvents_OnExecute(ByVal Context As Inventor.NameValueMap) As Long
-        ' A second press restarts the command instead of stacking a second session.
-        If m_bCommandIsRunning Then StopCommand()
-        StartCommand()
+        ' A second press restarts the command instead of stacking a second session; a command's
+        ' own ButtonDefinition_OnExecute does that after its checks.
+        ButtonDefinition_OnExecute(Context)
     End Function
 
     ' Sets the button that started this command

@@ -19,8 +19,8 @@ Module InventorHost
         Console.WriteLine("activated " & m_AddInType.FullName)
         PrintBars()
 
-        ' Standard input is read on its own thread; each line is carried out on the UI thread by the
-        ' timer, which keeps ticking while a dialog or message box is open.
+        ' Standard input is read on its own thread; each line is carried out on the UI thread by a
+        ' timer (StartTimer), so lines still run while a dialog or message box is open.
         Dim reader As New Threading.Thread(Sub()
                                                Dim line As String = Console.ReadLine()
                                                While line IsNot Nothing

@@ -80,7 +80,7 @@ Module InventorHost
         Dim rest As String = line.Substring(words(0).Length).Trim()
         Dim doc As Inventor.Document = m_App.ActiveDocument
         Dim numbers As Double() = Nothing
-        If "sketch axis select pick".Contains(words(0)) Then numbers = words.Skip(1).Select(Function(w) Double.Parse(w, CultureInfo.InvariantCulture)).ToArray()
+        If {"sketch", "axis", "select", "pick"}.Contains(words(0)) Then numbers = words.Skip(1).Select(Function(w) Double.Parse(w, CultureInfo.InvariantCulture)).ToArray()
 
         Select Case words(0)
             Case "part", "drawing"

@@ -109,19 +109,17 @@ End Class
 ''' The bars the add-ins name, by internal name.
 ''' </summary>
 Public Class CommandBars
-    Implements IEnumerable
+    Inherits ObjectsEnumerator
 
-    Friend ReadOnly Items As New List(Of CommandBar) From {New CommandBar("PMxPartFeatureCmdBar"), New CommandBar("PartToolsMenu"), New CommandBar("DrawingMangerToolsMenu")}
+    Friend Sub New()
+        MyBase.New({New CommandBar("PMxPartFeatureCmdBar"), New CommandBar("PartToolsMenu"), New CommandBar("DrawingMangerToolsMenu")})
+    End Sub
 
-    Default Public ReadOnly Property Item(ByVal InternalName As String) As CommandBar
+    Default Public Overloads ReadOnly Property Item(ByVal InternalName As String) As CommandBar
         Get
-            Return Items.Find(Function(bar) bar.InternalName = InternalName)
+            Return Items.Cast(Of CommandBar).FirstOrDefault(Function(bar) bar.InternalName = InternalName)
         End Get
     End Property
-
-    Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return Items.GetEnumerator()
-    End Function
 End Class
 
 Public Class CommandBar

@@ -143,7 +143,7 @@ Friend Class CheckSpellCmd
         With Style
             If .Name <> strDefaultName Then strXML = strXML & " Font='" & .Name & "'"
             ' Dividing by conSizeTime turns Word points back into drawing units, 12.5 -> 1.25.
-            If .Size <> 10.0 Then strXML = strXML & " FontSize='" & CStr(.Size / conSizeTime) & "'"
+            If .Size <> 10.0 Then strXML = strXML & " FontSize='" & (.Size / conSizeTime).ToString(Globalization.CultureInfo.InvariantCulture) & "'"
             If .Underline Then strXML = strXML & " Underline='True'"
             If .Bold Then strXML = strXML & " Bold='True'"
             If .Italic Then strXML = strXML & " Italic='True'"
@@ -229,7 +229,7 @@ Friend Class CheckSpellCmd
                     strDefaultName = oNewObject.TextStyle.Font
                 ElseIf TypeOf oNewObject Is Inventor.LeaderNote Then
                     strDefaultName = oNewObject.DimensionStyle.TextStyle.Font
-                Else
+                ElseIf TypeOf oNewObject Is Inventor.TextBox Then
                     strDefaultName = oNewObject.Style.Font
                 End If
 
@@ -238,6 +238,9 @@ Friend Class CheckSpellCmd
                     oXMLDoc = New Xml.XmlDocument
                     ' No external resources are resolved while parsing the wrapped text.
                     oXMLDoc.XmlResolver = Nothing
+                    ' Whitespace alone between two elements is kept: being neither text nor a
+                    ' StyleOverride, it goes through Word as a placeholder below.
+                    oXMLDoc.PreserveWhitespace = True
                     If TypeOf oNewObject Is Inventor.GeneralDimension Then
                         'This should be FormattedText is change to the text property
                         oXMLDoc.LoadXml("<TextBoxString>" + oNewObject.Text.FormattedText + "</TextBoxString>")
@@ -280,7 +283,7 @@ Friend Class CheckSpellCmd
                             .Size = conSizeTime
                             Try
                                 oAttr = oNode.Attributes.ItemOf("FontSize")
-                                .Size = Convert.ToSingle(oAttr.InnerText) * conSizeTime
+                                .Size = Convert.ToSingle(oAttr.InnerText, Globalization.CultureInfo.InvariantCulture) * conSizeTime
                             Catch ex As Exception
                                 oAttr = Nothing
                             End Try
@@ -461,7 +464,7 @@ Friend Class CheckSpellCmd
             Next
 
         Catch ex As Exception
-            MessageBox.Show("An error has occured: ", "Spell Checker")
+            MessageBox.Show("An error has occured: " & ex.Message, "Spell Checker")
         Finally
             If Not oWorkDoc Is Nothing Then
                 ' Marked as saved so Close does not prompt.

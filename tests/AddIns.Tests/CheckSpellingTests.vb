@@ -14,13 +14,31 @@ Public Class CheckSpellingTests
     End Sub
 
     <Fact>
+    Public Sub ANonTextObjectInTheSelectionLeavesTheTextToBeChecked()
+        Dim output As String = Host.Run("GeneralTools.dll", "drawing", "sketch 0 0 1 0 1 1", "note the quikc fox", "select 1 2", "click GeneralTools:CheckSpelling", "show")
+
+        Assert.Contains("entity 2: GeneralNote: the quick fox" & vbLf, output)
+    End Sub
+
+    <Fact>
+    Public Sub FontSizesAreReadAndWrittenWithAPointWhateverTheUsersDecimalSeparator()
+        Environment.SetEnvironmentVariable("LANG", "de_DE.UTF-8")
+        Dim output As String = Host.Run("GeneralTools.dll", "drawing", "note a <StyleOverride FontSize='0.35'>wrld</StyleOverride> b", "select 1", "click GeneralTools:CheckSpelling", "show")
+        Environment.SetEnvironmentVariable("LANG", Nothing)
+
+        Assert.Contains("entity 1: GeneralNote: a <StyleOverride FontSize='0.35'>weld</StyleOverride> b" & vbLf, output)
+    End Sub
+
+    <Fact>
     Public Sub StyleRunsLineBreaksAndFieldsKeepTheirPlacesAndUnchangedTextStaysUntouched()
         Dim output As String = Host.Run("GeneralTools.dll", "drawing",
                                         "note a <StyleOverride Bold='True'>brwn</StyleOverride> fox<Br/>at <Property Id='7'/> and <StyleOverride Italic='True' FontSize='0.35'>wrld</StyleOverride>",
-                                        "note fine <Property Id='7'/>", "select 1 2", "click GeneralTools:CheckSpelling", "show")
+                                        "note fine <Property Id='7'/>", "note teh <Property Id='7'/> <StyleOverride Bold='True'>brwn</StyleOverride>",
+                                        "select 1 2 3", "click GeneralTools:CheckSpelling", "show")
 
         Assert.Contains("entity 1: GeneralNote: a <StyleOverride Bold='True'>brawn</StyleOverride> fox<Br/>at <Property Id=""7"" /> and <StyleOverride FontSize='0.35' Italic='True'>weld</StyleOverride>" & vbLf, output)
         Assert.Contains("entity 2: GeneralNote: fine <Property Id='7'/>" & vbLf, output)
+        Assert.Contains("entity 3: GeneralNote: the <Property Id=""7"" /> <StyleOverride Bold='True'>brawn</StyleOverride>" & vbLf, output)
     End Sub
 
     <Fact>

@@ -257,17 +257,18 @@ Friend Class PitchHelixCmd
     ''' </summary>
     Private Function COGpt(ByVal oSection As PlanarSketch) As Point
 
-        Dim oProfile As Profile = oSection.Profiles.AddForSolid(True)
-
-        Dim oProps As RegionProperties = oProfile.RegionProperties
-        ' Set before Centroid is read so the centroid uses the high-accuracy setting.
-        oProps.Accuracy = AccuracyEnum.kHighAccuracy
-
-        Dim oSkPt2D As Point2d = Globals.InventorApplication.TransientGeometry.CreatePoint2d(oProps.Centroid.X, oProps.Centroid.y)
-        oSection.SketchPoints.Add(oSkPt2D)
         Dim oPt As Point
 
         Try
+            ' A sketch with no closed region has no solid profile, and AddForSolid throws.
+            Dim oProfile As Profile = oSection.Profiles.AddForSolid(True)
+
+            Dim oProps As RegionProperties = oProfile.RegionProperties
+            ' Set before Centroid is read so the centroid uses the high-accuracy setting.
+            oProps.Accuracy = AccuracyEnum.kHighAccuracy
+
+            Dim oSkPt2D As Point2d = Globals.InventorApplication.TransientGeometry.CreatePoint2d(oProps.Centroid.X, oProps.Centroid.y)
+            oSection.SketchPoints.Add(oSkPt2D)
 
             ' Converts the 2D sketch coordinates into a 3D model point on the sketch plane.
             oPt = oSection.SketchToModelSpace(oSkPt2D)

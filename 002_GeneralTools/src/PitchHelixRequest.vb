@@ -55,10 +55,11 @@ Friend Class PitchHelixRequest
         ' Twice the shortest distance from the start point to the axis gives the diameter, e.g. a
         ' point 10 from the axis gives D = 20.
         D = coef * measureTools.GetMinimumDistance(o, az)
-        ' Math.Ceiling rounds every count and pitch up before use, so 2.1 turns become 3 and a
-        ' pitch of 1.5 becomes 2.
-        Dim helixSplik3D As Inventor.SketchSpline3D = Coil_points(m_startHelixPt, CInt(Math.Ceiling(m_endPitchRev)), CInt(Math.Ceiling(m_endPitch)), CInt(Math.Ceiling(m_startPitchRev)), _
-            CInt(Math.Ceiling(m_startPitch)), D, CInt(Math.Ceiling(m_numberRevHelix)), CInt(Math.Ceiling(m_numberPtPerRev)))
+        ' Pitches are used as entered. Each count of turns is kept to a whole number of points, so
+        ' 1.5 turns at 4 points per turn give 6 points.
+        Dim nrppr As Integer = CInt(Math.Ceiling(m_numberPtPerRev))
+        Dim helixSplik3D As Inventor.SketchSpline3D = Coil_points(m_startHelixPt, Math.Round(m_endPitchRev * nrppr) / nrppr, m_endPitch, Math.Round(m_startPitchRev * nrppr) / nrppr, _
+            m_startPitch, D, Math.Round(m_numberRevHelix * nrppr) / nrppr, nrppr)
 
         Dim partDef As Inventor.ComponentDefinition
         ' Resolved at run time; the active document must be a part, the same one Coil_points adds
@@ -84,13 +85,13 @@ Friend Class PitchHelixRequest
         End Try
     End Sub
     ''' <summary>
-    ''' Points climb along model Z in three sections: stpr turns at start pitch, nrh turns whose
-    ''' pitch ramps from stp to endp, then endpr turns at end pitch. With nrppr 10, stpr 1, nrh 2
-    ''' and endpr 1 there are 41 points.
+    ''' Points climb along the selected axis (Z of the arrays) in three sections: stpr turns at
+    ''' start pitch, nrh turns whose pitch ramps from stp to endp, then endpr turns at end pitch.
+    ''' With nrppr 10, stpr 1, nrh 2 and endpr 1 there are 41 points.
     ''' </summary>
-    Private Function Coil_points(ByVal startpnt As Point, ByVal endpr As Integer, _
-    ByVal endp As Integer, ByVal stpr As Integer, ByVal stp As Integer, ByVal Diam As Double, _
-    ByVal nrh As Integer, ByVal nrppr As Integer) As SketchSpline3D
+    Private Function Coil_points(ByVal startpnt As Point, ByVal endpr As Double, _
+    ByVal endp As Double, ByVal stpr As Double, ByVal stp As Double, ByVal Diam As Double, _
+    ByVal nrh As Double, ByVal nrppr As Integer) As SketchSpline3D
 
         'startpnt - is a startpoint for start pitch
         'endpr - number of revolutions for end pitch
@@ -170,12 +171,12 @@ Friend Class PitchHelixRequest
             'write point numbers into points matrix
             pts(i + nrppr * stpr) = i
             'define angle change
-            an = (i - 1) * degstp
+            ' The angle goes on from the points of the section before, which may end part way
+            ' through a turn.
+            an = (i - 1 + nrppr * stpr) * degstp
             'this creates X coordinated with no reduction 
             'of radius, and assigning temp values
             Xt = Diam / 2 * Math.Cos(an * Math.PI / 180)
-            ' Each section restarts its angle at 0; a section holds whole turns of nrppr points,
-            ' so angle 0 follows on from the previous section.
             Yt = Diam / 2 * Math.Sin(an * Math.PI / 180)
 
             'assigning every next Z coordinates and adding 
@@ -202,13 +203,13 @@ Friend Class PitchHelixRequest
 
         'ramp 2 - end pitch phase, then concates X Y and Z from first and second phase
         Zsm = endp / nrppr
-        ' The extra point closes the last turn at 360 * endpr degrees; Z continues from where the
-        ' ramp left offs and rises endp/nrppr per point.
+        ' The extra point closes the last turn, endpr turns after the ramp's end; Z continues from
+        ' where the ramp left offs and rises endp/nrppr per point.
         For i = 1 To nrppr * endpr + 1
             'write point number in matrix
             pts(i + nrppr * nrh + nrppr * stpr) = i
             'define angle
-            an = (i - 1) * degstp
+            an = (i - 1 + nrppr * stpr + nrppr * nrh) * degstp
             'using temporary radius for each point
             Xt = Diam / 2 * Math.Cos(an * Math.PI / 180)
             Yt = Diam / 2 * Math.Sin(an * Math.PI / 180)
@@ -238,16 +239,24 @@ Friend Class PitchHelixRequest
         Dim splineX As Double
         Dim splineY As Double
         Dim splineZ As Double
-        ' Shifts all points so point 1 lands on the start point. The helix axis is then parallel
-        ' to model Z, Diam/2 along -X from the start point; the selected axis sets only the
-        ' diameter.
-        splineX = m_startHelixPt.X - X(1)
-        splineY = m_startHelixPt.Y - Y(1)
-        splineZ = m_startHelixPt.Z - Z(1)
+        ' The helix turns about the selected axis: C is the start point's foot on the axis, U runs
+        ' from C to the start point, W is the axis direction and V = W x U. The arrays' X, Y and Z
+        ' run along U, V and W, shifted so that point 1 lands on the start point.
+        Dim axisLine As Line = m_centerAxis.Line
+        Dim W As UnitVector = axisLine.Direction
+        Dim t As Double = (m_startHelixPt.X - axisLine.RootPoint.X) * W.X + (m_startHelixPt.Y - axisLine.RootPoint.Y) * W.Y + (m_startHelixPt.Z - axisLine.RootPoint.Z) * W.Z
+        Dim Ux As Double = (m_startHelixPt.X - axisLine.RootPoint.X - t * W.X) / (Diam / 2)
+        Dim Uy As Double = (m_startHelixPt.Y - axisLine.RootPoint.Y - t * W.Y) / (Diam / 2)
+        Dim Uz As Double = (m_startHelixPt.Z - axisLine.RootPoint.Z - t * W.Z) / (Diam / 2)
+        Dim Vx As Double = W.Y * Uz - W.Z * Uy, Vy As Double = W.Z * Ux - W.X * Uz, Vz As Double = W.X * Uy - W.Y * Ux
+        splineX = m_startHelixPt.X - X(1) * Ux - Z(1) * W.X
+        splineY = m_startHelixPt.Y - X(1) * Uy - Z(1) * W.Y
+        splineZ = m_startHelixPt.Z - X(1) * Uz - Z(1) * W.Z
         For oPt = 1 To nrppr * stpr + nrppr * nrh + nrppr * endpr + 1
 
             ' PtColl is zero based while the coordinate arrays start at 1, hence oPt - 1.
-            PtColl(oPt - 1) = transGeometry.CreatePoint(X(oPt) + splineX, Y(oPt) + splineY, Z(oPt) + splineZ)
+            PtColl(oPt - 1) = transGeometry.CreatePoint(splineX + X(oPt) * Ux + Y(oPt) * Vx + Z(oPt) * W.X, splineY + X(oPt) * Uy + Y(oPt) * Vy + Z(oPt) * W.Y, _
+                splineZ + X(oPt) * Uz + Y(oPt) * Vz + Z(oPt) * W.Z)
             Call objCol.Add(PtColl(oPt - 1))
         Next
         Dim oCoil As SketchSpline3D

@@ -96,6 +96,12 @@ Public Class Point
     Public Property Z As Double
 End Class
 
+Public Class UnitVector
+    Public Property X As Double
+    Public Property Y As Double
+    Public Property Z As Double
+End Class
+
 Public Class Point2d
     Public Property X As Double
     Public Property Y As Double

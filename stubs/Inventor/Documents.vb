@@ -66,7 +66,11 @@ Public Class Profiles
         m_Sketch = Sketch
     End Sub
 
+    ''' <summary>
+    ''' Fewer than three points close no region, so there is no profile to make.
+    ''' </summary>
     Public Function AddForSolid(Optional ByVal Combine As Boolean = True) As Profile
+        If m_Sketch.Polygon.Count < 3 Then Throw New ArgumentException("The sketch has no closed region.")
         Return New Profile With {.Sketch = m_Sketch}
     End Function
 End Class
@@ -110,6 +114,21 @@ End Class
 Public Class WorkAxis
     Friend Origin As Point
     Friend Direction As Point
+
+    Public ReadOnly Property Line As Line
+        Get
+            Dim length As Double = Math.Sqrt(Direction.X * Direction.X + Direction.Y * Direction.Y + Direction.Z * Direction.Z)
+            Return New Line With {.RootPoint = Origin, .Direction = New UnitVector With {.X = Direction.X / length, .Y = Direction.Y / length, .Z = Direction.Z / length}}
+        End Get
+    End Property
+End Class
+
+''' <summary>
+''' An endless line through RootPoint along Direction.
+''' </summary>
+Public Class Line
+    Public Property RootPoint As Point
+    Public Property Direction As UnitVector
 End Class
 
 Public Class Sketches3D

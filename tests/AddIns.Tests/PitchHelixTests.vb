@@ -37,6 +37,22 @@ Public Class PitchHelixTests
     End Sub
 
     <Fact>
+    Public Sub TheHelixTurnsAboutThePickedAxisWithTheFractionalPitchAndTurnsEntered()
+        Dim output As String = Host.Run("GeneralTools.dll", "part", "sketch 20 0 30 0 30 10 20 10", "axis 0 0 0 1 0 0", "click GeneralTools:PitchHelix",
+                                        "set tSTP 1.5", "set tSTPR 1.5", "pick 1", "pick 2", "press OK", "show")
+
+        Assert.Contains("spline kACADSplineFit, 27 points from (25, 5, 0) to (45.6875, -5, 0)" & vbLf, output)
+    End Sub
+
+    <Fact>
+    Public Sub ASketchWithNoClosedRegionIsToldAndKeepsOKOff()
+        Dim output As String = Host.Run("GeneralTools.dll", "part", "sketch 0 0 10 0", "axis 0 0 0 1 0 0", "click GeneralTools:PitchHelix", "pick 1", "pick 2", "show")
+
+        Assert.Contains("window opened: GeneralTools: Could not create workpoint", output)
+        Assert.Contains("  OKButton 'OK' disabled", output)
+    End Sub
+
+    <Fact>
     Public Sub CancelLeavesThePartUnchangedAndADrawingIsRefused()
         Dim output As String = Run("pick 1", "pick 2", "press Cancel", "show", "drawing", "click GeneralTools:PitchHelix", "press OK")
 

@@ -13,8 +13,8 @@ Public MustInherit Class Command
     Protected m_MouseEvents As Inventor.MouseEvents = Nothing
     Protected m_TriadEvents As Inventor.TriadEvents = Nothing
     ''' <summary>
-    ''' Must be set through SetButton before StartCommand or StopCommand, since both call
-    ''' m_Button.UnPressed.
+    ''' Must be set through SetButton before StartCommand or StopCommand, since they call
+    ''' m_Button.Pressed and m_Button.UnPressed.
     ''' </summary>
     Protected m_Button As Button
     Protected m_Interaction As Interaction = Nothing
@@ -43,7 +43,7 @@ Public MustInherit Class Command
     Public Overridable Sub StartCommand()
         ' Start the command
         StartInteraction()
-        m_Button.UnPressed()
+        m_Button.Pressed()
         ' The flag is set only after the session has started, so a failure in StartInteraction
         ' leaves it False.
         m_bCommandIsRunning = True

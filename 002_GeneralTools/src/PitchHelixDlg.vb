@@ -218,7 +218,7 @@ Partial Class PitchHelixDlg
     End Sub
 
     Private Sub tNRPPR_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tNRPPR.TextChanged
-        If ValidateFloatInput(tNRPPR.Text) = False Then
+        If ValidateIntInput(tNRPPR.Text) = False Then
             tNRPPR.ForeColor = Color.Red
             OKButton.Enabled = False
         Else

@@ -23,12 +23,13 @@ namespace RegisterDrawingTools
         };
         /// <summary>
         /// DllImport loads DrawingTools.dll by name at call time, so a missing or misplaced DLL
-        /// fails only when Register or Unregister runs.
+        /// fails only when Register or Unregister runs. Each returns an HRESULT, which Register and
+        /// Unregister throw when it tells of a failure.
         /// </summary>
         [DllImport("DrawingTools.dll", EntryPoint = "DllRegisterServer")]
-        internal static extern void Register_DrawingTools();
+        internal static extern int Register_DrawingTools();
         [DllImport("DrawingTools.dll", EntryPoint = "DllUnregisterServer")]
-        internal static extern void Unregister_DrawingTools();
+        internal static extern int Unregister_DrawingTools();
         #region Standard properties
         public string GuidString
         {
@@ -61,12 +62,12 @@ namespace RegisterDrawingTools
 
         public void Register()
         {
-            Register_DrawingTools();
+            Marshal.ThrowExceptionForHR(Register_DrawingTools());
         }
 
         public void Unregister()
         {
-            Unregister_DrawingTools();
+            Marshal.ThrowExceptionForHR(Unregister_DrawingTools());
         }
 
         /// <summary>

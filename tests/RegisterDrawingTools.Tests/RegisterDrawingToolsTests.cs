@@ -14,10 +14,10 @@ namespace RegisterDrawingTools.Tests
             Path.GetDirectoryName(new Uri(typeof(RegisterDrawingToolsTests).Assembly.CodeBase).LocalPath),
             "RegisterDrawingTools.exe");
 
-        // Runs the exe as a user does and returns its exit code and what it printed.
-        private static int Run(string arg, out string output)
+        // Runs the exe, or a copy of it, as a user does and returns its exit code and what it printed.
+        private static int Run(string arg, out string output, string exe = null)
         {
-            var start = new ProcessStartInfo("mono", "\"" + Exe + "\" " + arg)
+            var start = new ProcessStartInfo("mono", "\"" + (exe ?? Exe) + "\" " + arg)
             {
                 UseShellExecute = false,
                 RedirectStandardOutput = true
@@ -46,6 +46,23 @@ namespace RegisterDrawingTools.Tests
             Assert.Equal(0, Run("/unregister", out output));
             Assert.Contains("DllUnregisterServer ran", output);
             Assert.Null(Registry.ClassesRoot.OpenSubKey(AddInKey));
+        }
+
+        [Fact]
+        public void AFailingDrawingToolsDllFailsTheRunAndWritesNoKey()
+        {
+            // A copy of the program beside a DrawingTools.dll whose exports return E_ACCESSDENIED.
+            string dir = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName());
+            Directory.CreateDirectory(dir);
+            foreach (string file in new[] { "RegisterDrawingTools.exe", "InventorRegistration.dll" })
+                File.Copy(Path.Combine(Path.GetDirectoryName(Exe), file), Path.Combine(dir, file));
+            File.WriteAllText(Path.Combine(dir, "failing.c"),
+                "int DllRegisterServer(void) { return (int)0x80070005; }\nint DllUnregisterServer(void) { return (int)0x80070005; }\n");
+            Process.Start("gcc", "-shared -fPIC -o \"" + Path.Combine(dir, "DrawingTools.dll") + "\" \"" + Path.Combine(dir, "failing.c") + "\"").WaitForExit();
+
+            Assert.NotEqual(0, Run("/register", out _, Path.Combine(dir, "RegisterDrawingTools.exe")));
+            Assert.Null(Registry.ClassesRoot.OpenSubKey(AddInKey));
+            Assert.NotEqual(0, Run("/unregister", out _, Path.Combine(dir, "RegisterDrawingTools.exe")));
         }
 
         [Fact]

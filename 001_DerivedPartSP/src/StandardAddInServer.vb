@@ -55,14 +55,19 @@ Public Class StandardAddInServer
         ' when the Inventor session is terminated.
 
         ' Release objects.
+        If Not Globals.InteractionEvents Is Nothing Then Globals.InteractionEvents.Stop()
+        Globals.InteractionEvents = Nothing
+        m_DerivedPart_SPCmdBtnDef = Nothing
+        m_UserInterfaceEvents = Nothing
+        Globals.InventorApplication = Nothing
         GC.Collect()
         ' Waits for finalizers queued by the collection so released COM wrappers let go of
         ' Inventor objects before the add-in unloads.
         GC.WaitForPendingFinalizers()
     End Sub
     Private Sub DerivePartBtnDef_OnExecute(ByVal Context As Inventor.NameValueMap) Handles m_DerivedPart_SPCmdBtnDef.OnExecute
-        ' Exceptions are swallowed: if starting InteractionEvents fails, the form stays open
-        ' without events.
+        ' If starting InteractionEvents fails, the user is told, and the form stays open without
+        ' events.
         Try
             'Create an instance of DerivedPartForm.
             m_DerivedPart_SPForm = New DerivedPart_SPForm()
@@ -76,6 +81,7 @@ Public Class StandardAddInServer
             Globals.InteractionEvents.Start()
 
         Catch ex As Exception
+            MsgBox("Derived Part failed: " & ex.Message)
 
         End Try
     End Sub
@@ -112,14 +118,13 @@ Public Class StandardAddInServer
 
         Try
             If (Not strBtnStdIcon Is Nothing) Then
-                Dim srcImage As System.Drawing.Image
-
                 ' Icon names default to an empty string rather than Nothing, so this check passes;
                 ' an absent or unmatched resource then throws here, and the catch keeps the
-                ' picture as Type.Missing.
-                Dim imageStream As IO.Stream = Me.GetType().Assembly.GetManifestResourceStream(strBtnStdIcon)
-                srcImage = New System.Drawing.Bitmap(imageStream)
-                vStdPict = ImageToPictureConverter.Convert(srcImage)
+                ' picture as Type.Missing. The picture holds its own copy, so Using lets go of the
+                ' stream and the bitmap.
+                Using imageStream As IO.Stream = Me.GetType().Assembly.GetManifestResourceStream(strBtnStdIcon), srcImage As New System.Drawing.Bitmap(imageStream)
+                    vStdPict = ImageToPictureConverter.Convert(srcImage)
+                End Using
             End If
         Catch ex As Exception
 
@@ -128,10 +133,9 @@ Public Class StandardAddInServer
 
         Try
             If (Not strBtnLrgIcon Is Nothing) Then
-                Dim srcImage As System.Drawing.Image
-                Dim imageStream As IO.Stream = Me.GetType().Assembly.GetManifestResourceStream(strBtnLrgIcon)
-                srcImage = New System.Drawing.Bitmap(imageStream)
-                vLrgPict = ImageToPictureConverter.Convert(srcImage)
+                Using imageStream As IO.Stream = Me.GetType().Assembly.GetManifestResourceStream(strBtnLrgIcon), srcImage As New System.Drawing.Bitmap(imageStream)
+                    vLrgPict = ImageToPictureConverter.Convert(srcImage)
+                End Using
             End If
         Catch ex As Exception
 

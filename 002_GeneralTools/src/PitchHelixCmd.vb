@@ -267,7 +267,7 @@ Friend Class PitchHelixCmd
             ' Set before Centroid is read so the centroid uses the high-accuracy setting.
             oProps.Accuracy = AccuracyEnum.kHighAccuracy
 
-            Dim oSkPt2D As Point2d = Globals.InventorApplication.TransientGeometry.CreatePoint2d(oProps.Centroid.X, oProps.Centroid.y)
+            Dim oSkPt2D As Point2d = Globals.InventorApplication.TransientGeometry.CreatePoint2d(oProps.Centroid.X, oProps.Centroid.Y)
             oSection.SketchPoints.Add(oSkPt2D)
 
             ' Converts the 2D sketch coordinates into a 3D model point on the sketch plane.

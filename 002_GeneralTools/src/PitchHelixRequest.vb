@@ -17,14 +17,14 @@ Friend Class PitchHelixRequest
     Private m_startHelixPt As Inventor.Point
 	Private m_selectSk As Inventor.PlanarSketch
 	Private m_centerAxis As Inventor.WorkAxis
-    Private m_filpDirc As String
+    Private m_flipDirection As String
     Private m_splineFitEnum As Inventor.SplineFitMethodEnum
     Private m_partFeatureOperation As Inventor.PartFeatureOperationEnum
 
 
     Public Sub New(ByRef application As Inventor.Application, ByRef startHelixPt As Inventor.Point, ByRef selectSk As Inventor.PlanarSketch, ByRef centerAxis As Inventor.WorkAxis, _
         ByVal endPitchRev As Double, ByVal endPitch As Double, ByVal startPitchRev As Double, _
-        ByVal startPitch As Double, ByVal numberRevHelix As Double, ByVal numberPtPerRev As Double, ByVal filpDirc As String, ByVal splineFitEnum As Inventor.SplineFitMethodEnum, ByVal partFeatureOperation As PartFeatureOperationEnum)
+        ByVal startPitch As Double, ByVal numberRevHelix As Double, ByVal numberPtPerRev As Double, ByVal flipDirection As String, ByVal splineFitEnum As Inventor.SplineFitMethodEnum, ByVal partFeatureOperation As PartFeatureOperationEnum)
 		m_application = application
 		m_startHelixPt = startHelixPt
 		m_centerAxis = centerAxis
@@ -36,7 +36,7 @@ Friend Class PitchHelixRequest
 
 		m_numberPtPerRev = numberPtPerRev
         m_numberRevHelix = numberRevHelix
-        m_filpDirc = filpDirc
+        m_flipDirection = flipDirection
         m_splineFitEnum = splineFitEnum
         m_partFeatureOperation = partFeatureOperation
     End Sub
@@ -58,15 +58,15 @@ Friend Class PitchHelixRequest
         ' Pitches are used as entered. Each count of turns is kept to a whole number of points, so
         ' 1.5 turns at 4 points per turn give 6 points.
         Dim nrppr As Integer = CInt(Math.Ceiling(m_numberPtPerRev))
-        Dim helixSplik3D As Inventor.SketchSpline3D = Coil_points(m_startHelixPt, Math.Round(m_endPitchRev * nrppr) / nrppr, m_endPitch, Math.Round(m_startPitchRev * nrppr) / nrppr, _
+        Dim helixSpline3D As Inventor.SketchSpline3D = Coil_points(m_startHelixPt, Math.Round(m_endPitchRev * nrppr) / nrppr, m_endPitch, Math.Round(m_startPitchRev * nrppr) / nrppr, _
             m_startPitch, D, Math.Round(m_numberRevHelix * nrppr) / nrppr, nrppr)
 
         Dim partDef As Inventor.ComponentDefinition
         ' Resolved at run time; the active document must be a part, the same one Coil_points adds
         ' its 3D sketch to.
-        partDef = m_application.ActiveDocument.Componentdefinition
+        partDef = m_application.ActiveDocument.ComponentDefinition
 
-        Dim helixPth As Inventor.Path = partDef.Features.SweepFeatures.CreatePath(helixSplik3D)
+        Dim helixPth As Inventor.Path = partDef.Features.SweepFeatures.CreatePath(helixSpline3D)
 
         ' Takes all closed loops of the selected sketch as the swept profile.
         Dim sketchProfile As Inventor.Profile = m_selectSk.Profiles.AddForSolid()
@@ -137,7 +137,7 @@ Friend Class PitchHelixRequest
         flip = 1
         ' Only this exact text flips; any other value keeps Z rising. The flip negates Z only,
         ' while offs keeps counting upward.
-        If (m_filpDirc = "Flip direction (-)") Then
+        If (m_flipDirection = "Flip direction (-)") Then
             flip = -1
         End If
         ' The start section begins at -stp*stpr and climbs stp/nrppr per point, ending one step
@@ -226,7 +226,7 @@ Friend Class PitchHelixRequest
         Next
 
         Dim compDef As ComponentDefinition
-        compDef = m_application.ActiveDocument.Componentdefinition
+        compDef = m_application.ActiveDocument.ComponentDefinition
 
         Dim sketch As Sketch3D = compDef.Sketches3D.Add()
         Dim transGeometry As TransientGeometry = m_application.TransientGeometry

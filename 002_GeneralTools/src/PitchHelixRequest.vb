@@ -45,16 +45,10 @@ Friend Class PitchHelixRequest
         'Build the helix spline from the member values and sweep the selected profile along it.
 
         Dim coef As Double = 2
-        Dim measureTools As Inventor.MeasureTools
-        measureTools = m_application.MeasureTools
-        Dim o As Inventor.Point
-        o = m_startHelixPt
-        Dim az As Inventor.WorkAxis
-        az = m_centerAxis
         Dim D As Double
         ' Twice the shortest distance from the start point to the axis gives the diameter, e.g. a
         ' point 10 from the axis gives D = 20.
-        D = coef * measureTools.GetMinimumDistance(o, az)
+        D = coef * m_application.MeasureTools.GetMinimumDistance(m_startHelixPt, m_centerAxis)
         ' Pitches are used as entered. Each count of turns is kept to a whole number of points, so
         ' 1.5 turns at 4 points per turn give 6 points.
         Dim nrppr As Integer = CInt(Math.Ceiling(m_numberPtPerRev))
@@ -71,11 +65,10 @@ Friend Class PitchHelixRequest
         ' Takes all closed loops of the selected sketch as the swept profile.
         Dim sketchProfile As Inventor.Profile = m_selectSk.Profiles.AddForSolid()
 
-        Dim sweep As Inventor.SweepFeature
         ' Only the sweep is guarded; errors while building the helix reach the caller, and the
         ' helix sketch stays in the part when the sweep fails.
         Try
-            sweep = partDef.Features.SweepFeatures.AddUsingPath(sketchProfile, helixPth, m_partFeatureOperation)
+            partDef.Features.SweepFeatures.AddUsingPath(sketchProfile, helixPth, m_partFeatureOperation)
 
             succeeded = True
         Catch
@@ -111,16 +104,10 @@ Friend Class PitchHelixRequest
 
         'seting a ofset for X and Y coordinates depanding on start pitch
         Dim offs As Double = 0 - stp * stpr
-        'Declaring two iteration variables and X and Y variables        
+        'Declaring the iteration variable and X and Y variables
         Dim i As Integer
-        Dim j As Integer
         Dim Xt As Double
         Dim Yt As Double
-        'definig offset for pitch change
-        Dim Zch As Double = (endp - stp) / 360 / (nrppr * nrh)
-
-        'definig negative offset for pitch change
-        Dim nZch As Double = (-Zch)
         'small offset for pitch change
         Dim Zsm As Double = stp / nrppr
         'definig matrix for X,Y and Z coordinates
@@ -129,7 +116,6 @@ Friend Class PitchHelixRequest
         ' 0 stays empty.
         Dim X(nrppr * stpr + nrppr * nrh + nrppr * endpr + 1) As Double
         Dim Y(nrppr * stpr + nrppr * nrh + nrppr * endpr + 1) As Double
-        Dim pts(nrppr * stpr + nrppr * nrh + nrppr * endpr + 1) As Integer
         'defining an angle
         Dim an As Double
         'defining flip pitch direction value
@@ -143,8 +129,6 @@ Friend Class PitchHelixRequest
         ' The start section begins at -stp*stpr and climbs stp/nrppr per point, ending one step
         ' below zero, so resetting offs to 0 afterwards continues without a gap.
         For i = 1 To nrppr * stpr
-            'write point numbers into points matrix
-            pts(i) = i
             'calculating angle:
             'one degree in one step * number of points
             an = (i - 1) * degstp
@@ -154,8 +138,6 @@ Friend Class PitchHelixRequest
             'Y coordinate
             'Y = Radius * Sin(angle)
             Y(i) = Diam / 2 * Math.Sin(an * Math.PI / 180)
-            'write point number in matrix
-            pts(i) = i
             'Z coordinate for start pitch
             Z(i) = flip * offs
             'sets Z as a grater value
@@ -168,8 +150,6 @@ Friend Class PitchHelixRequest
         'Assigning x by runind this loop - assigning initial values
         'radius reduction is 0 till the end of loop
         For i = 1 To nrppr * nrh
-            'write point numbers into points matrix
-            pts(i + nrppr * stpr) = i
             'define angle change
             ' The angle goes on from the points of the section before, which may end part way
             ' through a turn.
@@ -179,20 +159,12 @@ Friend Class PitchHelixRequest
             Xt = Diam / 2 * Math.Cos(an * Math.PI / 180)
             Yt = Diam / 2 * Math.Sin(an * Math.PI / 180)
 
-            'assigning every next Z coordinates and adding 
-            'a small value of pitch change
-            nZch = Zch + nZch
             ' The slash is floating division, so the step grows linearly to (stp + (endp - stp) *
             ' i / (nrppr*nrh)) / nrppr. With stp 4, endp 8, nrppr 4 and nrh 1 the steps are 1.25,
             ' 1.5, 1.75, 2, and Z reads 0, 1.25, 2.75, 4.5.
             Zsm = stp / nrppr + (endp - stp) / 360 * degstp * (i / (nrppr * nrh))
             'assigning temporary X end Y values - it is a tool for reduction 
             'radius in the next loop
-            X(i + nrppr * stpr) = Xt
-            Y(i + nrppr * stpr) = Yt
-
-            'write point number in matrix
-            pts(i + nrppr * stpr) = i
             X(i + nrppr * stpr) = Xt
             Y(i + nrppr * stpr) = Yt
             'Z coordinate for start pitch
@@ -206,16 +178,12 @@ Friend Class PitchHelixRequest
         ' The extra point closes the last turn, endpr turns after the ramp's end; Z continues from
         ' where the ramp left offs and rises endp/nrppr per point.
         For i = 1 To nrppr * endpr + 1
-            'write point number in matrix
-            pts(i + nrppr * nrh + nrppr * stpr) = i
             'define angle
             an = (i - 1 + nrppr * stpr + nrppr * nrh) * degstp
             'using temporary radius for each point
             Xt = Diam / 2 * Math.Cos(an * Math.PI / 180)
             Yt = Diam / 2 * Math.Sin(an * Math.PI / 180)
 
-            'write point number in matrix
-            pts(i + nrppr * nrh + nrppr * stpr) = i
             'create X and Y coordinates from temporary X and Y
             X(i + nrppr * nrh + nrppr * stpr) = Xt
             Y(i + nrppr * nrh + nrppr * stpr) = Yt
@@ -231,8 +199,6 @@ Friend Class PitchHelixRequest
         Dim sketch As Sketch3D = compDef.Sketches3D.Add()
         Dim transGeometry As TransientGeometry = m_application.TransientGeometry
         Dim objCol As ObjectCollection = m_application.TransientObjects.CreateObjectCollection()
-
-        Dim PtColl(nrppr * stpr + nrppr * nrh + nrppr * endpr + 1) As Point
 
         Dim oPt As Integer
 
@@ -254,15 +220,11 @@ Friend Class PitchHelixRequest
         splineZ = m_startHelixPt.Z - X(1) * Uz - Z(1) * W.Z
         For oPt = 1 To nrppr * stpr + nrppr * nrh + nrppr * endpr + 1
 
-            ' PtColl is zero based while the coordinate arrays start at 1, hence oPt - 1.
-            PtColl(oPt - 1) = transGeometry.CreatePoint(splineX + X(oPt) * Ux + Y(oPt) * Vx + Z(oPt) * W.X, splineY + X(oPt) * Uy + Y(oPt) * Vy + Z(oPt) * W.Y, _
-                splineZ + X(oPt) * Uz + Y(oPt) * Vz + Z(oPt) * W.Z)
-            Call objCol.Add(PtColl(oPt - 1))
+            Call objCol.Add(transGeometry.CreatePoint(splineX + X(oPt) * Ux + Y(oPt) * Vx + Z(oPt) * W.X, splineY + X(oPt) * Uy + Y(oPt) * Vy + Z(oPt) * W.Y, _
+                splineZ + X(oPt) * Uz + Y(oPt) * Vz + Z(oPt) * W.Z))
         Next
-        Dim oCoil As SketchSpline3D
         ' The caller's fit method decides how the spline passes through these points.
-        oCoil = sketch.SketchSplines3D.Add(objCol, m_splineFitEnum)
-        Return oCoil
+        Return sketch.SketchSplines3D.Add(objCol, m_splineFitEnum)
     End Function
 
 End Class

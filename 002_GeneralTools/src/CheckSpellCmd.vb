@@ -9,7 +9,7 @@ Friend Class CheckSpellCmd
     Private m_CheckSelectSet As Boolean
     Private m_JustSelectedEntities As Inventor.ObjectsEnumerator
     Private Const strPropertyValue As String = "<Property Value>"
-    Private Const conSizeTime As Single = 10.0!
+    Private Const conSizeFactor As Single = 10.0!
     Private strDefaultName As String
 
 
@@ -142,8 +142,8 @@ Friend Class CheckSpellCmd
 
         With Style
             If .Name <> strDefaultName Then strXML = strXML & " Font='" & .Name & "'"
-            ' Dividing by conSizeTime turns Word points back into drawing units, 12.5 -> 1.25.
-            If .Size <> 10.0 Then strXML = strXML & " FontSize='" & (.Size / conSizeTime).ToString(Globalization.CultureInfo.InvariantCulture) & "'"
+            ' Dividing by conSizeFactor turns Word points back into drawing units, 12.5 -> 1.25.
+            If .Size <> conSizeFactor Then strXML = strXML & " FontSize='" & (.Size / conSizeFactor).ToString(Globalization.CultureInfo.InvariantCulture) & "'"
             If .Underline Then strXML = strXML & " Underline='True'"
             If .Bold Then strXML = strXML & " Bold='True'"
             If .Italic Then strXML = strXML & " Italic='True'"
@@ -185,41 +185,41 @@ Friend Class CheckSpellCmd
 
             Dim i As Integer
             Dim NumberOfItems As Integer
-            Dim MyArray As Array
+            Dim ItemsToCheck As Array
 
             If m_CheckSelectSet = True Then
                 NumberOfItems = SelectSet.Count
 
                 ' One extra slot so indexes match the 1-based Inventor collections; slot 0 stays
                 ' empty.
-                MyArray = Array.CreateInstance(GetType(Object), NumberOfItems + 1)
+                ItemsToCheck = Array.CreateInstance(GetType(Object), NumberOfItems + 1)
 
                 For i = 1 To NumberOfItems
-                    MyArray.SetValue(SelectSet.Item(i), i)
+                    ItemsToCheck.SetValue(SelectSet.Item(i), i)
                 Next
             Else
                 NumberOfItems = m_JustSelectedEntities.Count
 
-                MyArray = Array.CreateInstance(GetType(Object), NumberOfItems + 1)
+                ItemsToCheck = Array.CreateInstance(GetType(Object), NumberOfItems + 1)
 
                 For i = 1 To NumberOfItems
-                    MyArray.SetValue(m_JustSelectedEntities.Item(i), i)
+                    ItemsToCheck.SetValue(m_JustSelectedEntities.Item(i), i)
                 Next
             End If
 
             Dim oNewObject As Object
-            Dim lTempCount As Long
-            Dim strTemp As String
+            Dim lNodeIndex As Long
+            Dim strUnchecked As String
             Dim strChecked As String
             Dim oNode As Xml.XmlNode
-            Dim colStrOverrideNodes As Xml.XmlNodeList
+            Dim colChildNodes As Xml.XmlNodeList
             Dim oAttr As Xml.XmlAttribute
-            Dim SpellFailColl As System.Collections.Specialized.StringCollection
+            Dim FieldXmlColl As System.Collections.Specialized.StringCollection
             Dim oXMLDoc As Xml.XmlDocument
 
             For i = 1 To NumberOfItems
 
-                oNewObject = MyArray.GetValue(i)
+                oNewObject = ItemsToCheck.GetValue(i)
 
                 'get a items default style with an alternative method for GeneralDimension
                 If TypeOf oNewObject Is Inventor.GeneralDimension Then
@@ -258,11 +258,11 @@ Friend Class CheckSpellCmd
                     Dim oSel As Word.Selection = oWordApp.Selection
 
                     oNode = Nothing
-                    colStrOverrideNodes = oXMLDoc.ChildNodes(0).ChildNodes
-                    SpellFailColl = New System.Collections.Specialized.StringCollection
+                    colChildNodes = oXMLDoc.ChildNodes(0).ChildNodes
+                    FieldXmlColl = New System.Collections.Specialized.StringCollection
 
-                    For lTempCount = 0 To colStrOverrideNodes.Count - 1
-                        oNode = colStrOverrideNodes.Item(lTempCount)
+                    For lNodeIndex = 0 To colChildNodes.Count - 1
+                        oNode = colChildNodes.Item(lNodeIndex)
 
                         ' Every node starts from the defaults, so a style never carries over from
                         ' the previous node. A missing attribute leaves Item returning Nothing,
@@ -277,13 +277,13 @@ Friend Class CheckSpellCmd
                                 oAttr = Nothing
                             End Try
 
-                            ' Word point sizes are the drawing font sizes times conSizeTime, so
+                            ' Word point sizes are the drawing font sizes times conSizeFactor, so
                             ' FontSize 0.35 is typed as 3.5 pt. The reset value 10 stands for
                             ' FontSize 1, which MakeStyleXML treats as default and leaves out.
-                            .Size = conSizeTime
+                            .Size = conSizeFactor
                             Try
                                 oAttr = oNode.Attributes.ItemOf("FontSize")
-                                .Size = Convert.ToSingle(oAttr.InnerText, Globalization.CultureInfo.InvariantCulture) * conSizeTime
+                                .Size = Convert.ToSingle(oAttr.InnerText, Globalization.CultureInfo.InvariantCulture) * conSizeFactor
                             Catch ex As Exception
                                 oAttr = Nothing
                             End Try
@@ -326,18 +326,18 @@ Friend Class CheckSpellCmd
                             oSel.TypeText(vbCr)
                         ElseIf oNode.Name.Equals("StyleOverride") = False And oNode.Name.Equals("#text") = False Then
                             ' Property fields and other non-text elements are typed as this
-                            ' placeholder, and their XML is queued in SpellFailColl. On rebuild,
+                            ' placeholder, and their XML is queued in FieldXmlColl. On rebuild,
                             ' each placeholder found takes the next queued entry in order, so the
                             ' check must leave the placeholder text unchanged.
                             oSel.TypeText(strPropertyValue)
-                            SpellFailColl.Add(oNode.OuterXml)
+                            FieldXmlColl.Add(oNode.OuterXml)
                         Else
                             If oNode.HasChildNodes = True Then
                                 ' When a StyleOverride begins with a field, the field's XML is
                                 ' queued for the placeholder.
                                 If oNode.FirstChild.Name.Equals("StyleOverride") = False And oNode.FirstChild.Name.Equals("#text") = False Then
                                     oSel.TypeText(strPropertyValue)
-                                    SpellFailColl.Add(oNode.FirstChild.OuterXml)
+                                    FieldXmlColl.Add(oNode.FirstChild.OuterXml)
                                 ElseIf oNode.InnerText.Equals("") Then
                                     oSel.TypeText(" ")
                                 Else
@@ -354,7 +354,7 @@ Friend Class CheckSpellCmd
 
                     Next
 
-                    strTemp = oWorkDoc.Range.Text
+                    strUnchecked = oWorkDoc.Range.Text
                     ' CheckGrammar also checks spelling; comparing the text before and after shows
                     ' whether anything changed.
                     oWorkDoc.CheckGrammar()
@@ -365,17 +365,17 @@ Friend Class CheckSpellCmd
                     ' An empty Word document still returns one paragraph mark, so a length of 1
                     ' means there is nothing to write back. Unchanged text is skipped so the
                     ' item's FormattedText is left untouched.
-                    If strChecked.Length <> 1 And strChecked <> strTemp Then
+                    If strChecked.Length <> 1 And strChecked <> strUnchecked Then
 
                         Dim lpItem As Long
                         Dim strStyleOverride As String
                         Dim strSpellCheckedXML As String
-                        Dim lCurrentFail As Long
+                        Dim lCurrentField As Long
 
                         strStyleOverride = ""
                         strSpellCheckedXML = ""
                         lpItem = 1
-                        lCurrentFail = 0
+                        lCurrentField = 0
 
                         ' Style of the first character, emitted only at lpItem = 1 by the branches
                         ' below.
@@ -410,8 +410,8 @@ Friend Class CheckSpellCmd
                                     ' this skips the whole 16-character placeholder.
                                     lpItem = lpItem + (strPropertyValue.Length - 1)
 
-                                    strSpellCheckedXML = strSpellCheckedXML & SpellFailColl.Item(lCurrentFail)
-                                    lCurrentFail = lCurrentFail + 1
+                                    strSpellCheckedXML = strSpellCheckedXML & FieldXmlColl.Item(lCurrentField)
+                                    lCurrentField = lCurrentField + 1
 
                                     If strStyleOverride <> "" Then
                                         strSpellCheckedXML = strSpellCheckedXML & "</StyleOverride>"
@@ -457,7 +457,7 @@ Friend Class CheckSpellCmd
                         End If
                     End If
 
-                    MyArray.SetValue(oNewObject, i)
+                    ItemsToCheck.SetValue(oNewObject, i)
 
                 End If
 

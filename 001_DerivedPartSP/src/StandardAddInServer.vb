@@ -160,9 +160,7 @@ Public Class StandardAddInServer
     ReadOnly Property ApplicationAddInServer_Automation() As Object Implements Inventor.ApplicationAddInServer.Automation
         Get
             ' Nothing means the add-in exposes no automation object to other clients.
-            Dim oAutomation As Object
-            oAutomation = Nothing
-            Return oAutomation
+            Return Nothing
         End Get
     End Property
 
@@ -195,7 +193,7 @@ Public Class StandardAddInServer
         ''' subclass, which is why this class inherits AxHost.
         ''' </summary>
         Public Shared Function Convert(ByVal image As Image) As IPictureDisp
-            Return CType(GetIPictureDispFromPicture(image), IPictureDisp)
+            Return GetIPictureDispFromPicture(image)
         End Function
     End Class 'ImageToPictureConverter
 End Class

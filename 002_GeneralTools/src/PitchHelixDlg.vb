@@ -88,7 +88,7 @@ Partial Class PitchHelixDlg
     ''' goes back to the caller.
     ''' </summary>
     Private Sub pitchHelixChangeProcessor_OnExecute(ByVal document As _Document, ByVal context As NameValueMap, ByRef succeeded As Boolean)
-        m_pitchHelixButton.m_Command.ExecuteCommand(CType(document, Document), context, succeeded)
+        m_pitchHelixButton.m_Command.ExecuteCommand(document, context, succeeded)
     End Sub
 
     ''' <summary>
@@ -273,7 +273,7 @@ Partial Class PitchHelixDlg
 
     Private Sub PitchHelixDlg_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
         'Get the keyboard events, particularly <ESC>
-        If Convert.ToInt32(e.KeyChar) = 27 Then
+        If Convert.ToInt32(e.KeyChar) = Keys.Escape Then
             'Stop the command.
             m_pitchHelixButton.m_Command.StopCommand()
         End If

@@ -32,7 +32,7 @@ Friend Class PitchHelixCmd
     ''' Model-space point at the profile centroid, set when the profile is picked. It stays Nothing
     ''' if the conversion failed.
     ''' </summary>
-    Dim m_starthelixpnt As Point
+    Dim m_startHelixPt As Point
 
 
     Public Overloads Overrides Sub ExecuteCommand(ByVal document As Document, ByVal context As NameValueMap, ByRef succeeded As Boolean)
@@ -43,7 +43,7 @@ Friend Class PitchHelixCmd
 
         ' StopCommand has already disposed the dialog, so the request is built from the field
         ' copies made in UpdateCommandStatus.
-        Dim request As PitchHelixRequest = New PitchHelixRequest(Globals.InventorApplication, m_starthelixpnt, m_profile, m_axis, m_endPitchRev, m_endPitch, m_startPitchRev, m_startPitch, m_transitionPitchRev, m_NumberPtPerRev, m_direction, m_smooth, m_featureOperation)
+        Dim request As PitchHelixRequest = New PitchHelixRequest(Globals.InventorApplication, m_startHelixPt, m_profile, m_axis, m_endPitchRev, m_endPitch, m_startPitchRev, m_startPitch, m_transitionPitchRev, m_NumberPtPerRev, m_direction, m_smooth, m_featureOperation)
         'Do the operation...
         request.OnExecute(document, context, succeeded)
 
@@ -152,10 +152,10 @@ Friend Class PitchHelixCmd
         If m_pitchHelixCmdDlg.AllParametersAreValid = False Then Return
 
 
-        If m_starthelixpnt IsNot Nothing And m_axis IsNot Nothing Then
+        If m_startHelixPt IsNot Nothing And m_axis IsNot Nothing Then
             ' The diameter is twice the distance from the centroid point to the axis, e.g. 12.5
             ' away gives 25.
-            m_pitchHelixCmdDlg.tDIAM.Text = 2 * Globals.InventorApplication.MeasureTools.GetMinimumDistance(m_starthelixpnt, m_axis, InferredTypeEnum.kNoInference, InferredTypeEnum.kNoInference)
+            m_pitchHelixCmdDlg.tDIAM.Text = 2 * Globals.InventorApplication.MeasureTools.GetMinimumDistance(m_startHelixPt, m_axis, InferredTypeEnum.kNoInference, InferredTypeEnum.kNoInference)
         End If
 
         ' These copies are what ExecuteCommand hands on, because the dialog is gone by then.
@@ -170,7 +170,7 @@ Friend Class PitchHelixCmd
         m_direction = m_pitchHelixCmdDlg.FlipDirectionButton.Text
 
         'Are the required inputs done...?
-        If (((m_starthelixpnt IsNot Nothing) And (m_profile IsNot Nothing) And (m_axis IsNot Nothing) And (m_endPitch > 0)) _
+        If (((m_startHelixPt IsNot Nothing) And (m_profile IsNot Nothing) And (m_axis IsNot Nothing) And (m_endPitch > 0)) _
         And (m_endPitchRev > 0) _
         And (m_startPitch > 0) _
         And (m_startPitchRev > 0) _
@@ -215,7 +215,7 @@ Friend Class PitchHelixCmd
             If m_pitchHelixCmdDlg.CheckBoxProfile.Checked = True And TypeOf obj Is PlanarSketch Then
 
                 m_profile = obj
-                m_starthelixpnt = COGpt(m_profile)
+                m_startHelixPt = COGpt(m_profile)
                 m_pitchHelixCmdDlg.CheckBoxProfile.Checked = False
 
                 'check to see if axis has value
@@ -255,23 +255,23 @@ Friend Class PitchHelixCmd
     ''' Changes the sketch as a side effect: it adds a solid profile and a sketch point at the
     ''' centroid. On failure it shows a message and returns Nothing, which keeps OK disabled.
     ''' </summary>
-    Private Function COGpt(ByVal oSection As PlanarSketch) As Point
+    Private Function COGpt(ByVal oSketch As PlanarSketch) As Point
 
         Dim oPt As Point
 
         Try
             ' A sketch with no closed region has no solid profile, and AddForSolid throws.
-            Dim oProfile As Profile = oSection.Profiles.AddForSolid(True)
+            Dim oProfile As Profile = oSketch.Profiles.AddForSolid(True)
 
             Dim oProps As RegionProperties = oProfile.RegionProperties
             ' Set before Centroid is read so the centroid uses the high-accuracy setting.
             oProps.Accuracy = AccuracyEnum.kHighAccuracy
 
             Dim oSkPt2D As Point2d = Globals.InventorApplication.TransientGeometry.CreatePoint2d(oProps.Centroid.X, oProps.Centroid.Y)
-            oSection.SketchPoints.Add(oSkPt2D)
+            oSketch.SketchPoints.Add(oSkPt2D)
 
             ' Converts the 2D sketch coordinates into a 3D model point on the sketch plane.
-            oPt = oSection.SketchToModelSpace(oSkPt2D)
+            oPt = oSketch.SketchToModelSpace(oSkPt2D)
         Catch
 
             MsgBox("Could not create workpoint")
